@@ -232,8 +232,6 @@ Public Class AddinModule
       For Each oBtn In ExcelApp.VBE.CommandBars.FindControls(Tag:=Me.sTagMain)
 
         oBtn.Delete()
-        ' Only the first match is deleted per call.
-        Exit For
 
       Next
 

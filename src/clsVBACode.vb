@@ -72,14 +72,13 @@ Public Class clsVBACode
                 .Connection.Close()
             End With
 
-            ' True is returned only when the lookup result is not greater than zero. A failed
-            ' lookup also returns False.
+            ' True is returned only when a row matches. A failed lookup returns False.
             If c > 0 Then
 
-                Alias_Exist = False
+                Alias_Exist = True
                 Exit Function
             Else
-                Alias_Exist = True
+                Alias_Exist = False
                 Exit Function
             End If
 

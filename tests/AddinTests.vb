@@ -28,7 +28,7 @@ Public Class AddinTests
         Using answers As New Answers()
             answers.Answer("NET Co Library", Sub(f) Answers.Find(Of Button)(f, "OK").PerformClick())
             host.Click("ABOUT")
-            Assert.True(answers.Done)
+            answers.Check()
             Assert.Contains("© 2007 Example Author", answers.Messages.Single())
         End Using
         host.Addin.OnDisconnection()

@@ -79,6 +79,7 @@ Public Class Answers
     Private ReadOnly m_Steps As New Queue(Of Tuple(Of String, Action(Of Form)))
     Private ReadOnly m_Timer As New Timer() With {.Interval = 100}
     Private m_Ticks As Integer
+    Private m_Failure As Exception
     Public ReadOnly Messages As New List(Of String)
 
     Public Sub New()
@@ -94,14 +95,8 @@ Public Class Answers
 
     ''' <summary>Adds a step that presses a message box's button, such as "OK" or "Yes".</summary>
     Public Function Press(ByVal button As String) As Answers
-        Return Answer(String.Empty, Sub(f) Find(Of Button)(f, button).PerformClick())
+        Return Answer("NET Co Library", Sub(f) Find(Of Button)(f, button).PerformClick())
     End Function
-
-    Public ReadOnly Property Done As Boolean
-        Get
-            Return m_Steps.Count = 0
-        End Get
-    End Property
 
     Private Sub Tick(ByVal sender As Object, ByVal e As EventArgs)
         m_Ticks += 1
@@ -109,18 +104,35 @@ Public Class Answers
         For Each f As Form In Application.OpenForms
             If f.Visible Then top = f
         Next
-        If m_Ticks > 150 Then
-            ' Twenty seconds without the awaited form: close all, so the test ends and fails.
-            m_Timer.Stop()
-            For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                f.Close()
-            Next
-            Return
-        End If
+        ' Twenty seconds without the awaited form fail the test.
+        If m_Ticks > 200 Then Fail(New TimeoutException("No form for the step " & m_Steps.Peek().Item1))
         If top Is Nothing OrElse m_Steps.Count = 0 OrElse Not top.Text.Contains(m_Steps.Peek().Item1) Then Return
         If top.GetType().Name = "MessageBoxForm" Then Messages.Add(CStr(top.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(top)))
         m_Ticks = 0
-        m_Steps.Dequeue().Item2.Invoke(top)
+        Dim action As Action(Of Form) = m_Steps.Dequeue().Item2
+        ' Run from the message loop, not in Tick, so that the forms the step opens get answered too.
+        top.BeginInvoke(New MethodInvoker(Sub()
+                                              Try
+                                                  action(top)
+                                              Catch ex As Exception
+                                                  Fail(ex)
+                                              End Try
+                                          End Sub))
+    End Sub
+
+    ''' <summary>Closes every form, so that the test ends; Check reports the failure.</summary>
+    Private Sub Fail(ByVal ex As Exception)
+        m_Failure = If(m_Failure, ex)
+        m_Timer.Stop()
+        For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+            f.Close()
+        Next
+    End Sub
+
+    ''' <summary>Fails the test when a step failed or was never taken.</summary>
+    Public Sub Check()
+        If m_Failure IsNot Nothing Then Throw New Exception("A step failed.", m_Failure)
+        Assert.Empty(m_Steps)
     End Sub
 
     ''' <summary>The control of that type whose Text, without its &amp;, is the given text, or the first when it is "".</summary>

@@ -68,4 +68,98 @@ Public Class CodeTests
         Assert.Equal({"hi"}, library.Rows("SELECT Code_Name FROM _Code"))
     End Sub
 
+    Private Shared Sub Store(ByVal library As Library)
+        library.Rows("INSERT INTO _Code (Main_Group, Sub_Group, Code_Name, Code_Note, Code_Text) VALUES ('Snippet Code', 'Text', 'greet', 'says hi', 'MsgBox 1'), " &
+                     "('Snippet Code', 'Math', 'add', 'adds', 'x = x + 1'), ('Snippet Code', 'Text', 'bye', 'says bye', 'MsgBox 2'), ('Modules', 'Text', 'Mod', '', 'Sub M()' || char(13, 10) || 'End Sub')")
+    End Sub
+
+    ''' <summary>Clicks the button and, in frmInsert, chooses the sub group Text and the alias, inserts and closes.</summary>
+    Private Shared Function Insert(ByVal host As Host, ByVal parameter As String, ByVal name As String) As Answers
+        Dim answers As New Answers()
+        answers.Answer("Insert", Sub(f)
+                                     Dim frm As BribeTo.frmInsert = CType(f, BribeTo.frmInsert)
+                                     frm.cboSubGroup.Text = "Text"
+                                     frm.lstAliases.SelectedIndex = frm.lstAliases.FindStringExact(name)
+                                     frm.btnInsert.PerformClick()
+                                     f.Close()
+                                 End Sub)
+        If name = String.Empty Then answers.Press("OK")
+        host.Click(parameter)
+        answers.Check()
+        Return answers
+    End Function
+
+    <Fact>
+    Public Sub Insert_puts_a_snippet_at_the_cursor_and_a_module_in_a_new_module()
+        Dim library As New Library()
+        Dim host As Host = Start(library)
+        Store(library)
+        host.App.VBE.ActiveCodePane.SetSelection(2, 1, 2, 1)
+        Insert(host, "INSERTSNIPPET", "greet")
+        Insert(host, "INSERTMOD", "Mod")
+        Assert.Equal("Option Explicit" & vbCrLf & "MsgBox 1" & vbCrLf & Text.Substring(17), host.Module1.Lines(1, 5))
+        Assert.Equal("Sub M()" & vbCrLf & "End Sub", host.App.VBE.ActiveVBProject.VBComponents(2).CodeModule.Lines(1, 2))
+    End Sub
+
+    <Fact>
+    Public Sub Insert_with_nothing_chosen_changes_no_module()
+        Dim library As New Library()
+        Dim host As Host = Start(library)
+        Store(library)
+        Assert.Contains("Choose", Insert(host, "INSERTMOD", "").Messages.Single())
+        Assert.Equal(4, host.Module1.CountOfLines)
+        Assert.Equal(1, host.App.VBE.ActiveVBProject.VBComponents.Count)
+    End Sub
+
+    ''' <summary>Opens the Code Library with its shortcut and runs the steps on it; OK answers each message.</summary>
+    Private Shared Sub Library_Steps(ByVal host As Host, ByVal messages As Integer, ByVal steps As Action(Of BribeTo.frmCodeLibrary))
+        Using answers As New Answers()
+            answers.Answer("Code Library", Sub(f)
+                                               steps(CType(f, BribeTo.frmCodeLibrary))
+                                               f.Close()
+                                           End Sub)
+            For i As Integer = 1 To messages
+                answers.Press("OK")
+            Next
+            host.Addin.ProcessShortcut("Ctrl+Shift+L")
+            answers.Check()
+        End Using
+    End Sub
+
+    Private Shared Sub Choose(ByVal frm As BribeTo.frmCodeLibrary, ByVal subGroup As String, ByVal name As String)
+        frm.cboMainGroup.Text = "Snippet Code"
+        frm.cboSubGroup.Text = subGroup
+        frm.lstAliases.SelectedIndex = frm.lstAliases.FindStringExact(name)
+    End Sub
+
+    <Fact>
+    Public Sub Code_library_shows_the_chosen_alias_and_updates_it_alone()
+        Dim library As New Library()
+        Dim host As Host = Start(library)
+        Store(library)
+        Library_Steps(host, 1, Sub(frm)
+                                   Choose(frm, "Math", "add")
+                                   Assert.Equal({"x = x + 1", "adds"}, {frm.txtCode.Text, frm.txtNote.Text})
+                                   Choose(frm, "Text", "greet")
+                                   Assert.Equal({"MsgBox 1", "says hi"}, {frm.txtCode.Text, frm.txtNote.Text})
+                                   frm.txtCode.Text = "MsgBox 3"
+                                   frm.btnUpdate.PerformClick()
+                               End Sub)
+        Assert.Equal({"greet|MsgBox 3|says hi", "add|x = x + 1|adds", "bye|MsgBox 2|says bye"}, library.Rows("SELECT Code_Name, Code_Text, Code_Note FROM _Code WHERE Main_Group = 'Snippet Code' ORDER BY ID"))
+    End Sub
+
+    <Fact>
+    Public Sub Code_library_deletes_the_chosen_alias_alone()
+        Dim library As New Library()
+        Dim host As Host = Start(library)
+        Store(library)
+        Library_Steps(host, 1, Sub(frm)
+                                   frm.btnDelete.PerformClick()
+                                   Choose(frm, "Text", "bye")
+                                   frm.btnDelete.PerformClick()
+                                   Assert.Equal(1, frm.lstAliases.Items.Count)
+                               End Sub)
+        Assert.Equal({"greet", "add", "Mod"}, library.Rows("SELECT Code_Name FROM _Code ORDER BY ID"))
+    End Sub
+
 End Class

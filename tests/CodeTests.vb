@@ -162,4 +162,101 @@ Public Class CodeTests
         Assert.Equal({"greet", "add", "Mod"}, library.Rows("SELECT Code_Name FROM _Code ORDER BY ID"))
     End Sub
 
+    <Theory>
+    <InlineData("", "", "MsgBox", True, "bye greet")>
+    <InlineData("", "", "MsgBox", False, "Mod add")>
+    <InlineData("Snippet Code", "e", "", True, "bye greet")>
+    Public Sub Search_finds_the_rows_that_match(ByVal mainGroup As String, ByVal name As String, ByVal code As String, ByVal checked As Boolean, ByVal found As String)
+        Dim library As New Library()
+        Dim host As Host = Start(library)
+        Store(library)
+        Using answers As New Answers()
+            answers.Answer("Search Code", Sub(f)
+                                              Dim frm As BribeTo.frmSearch = CType(f, BribeTo.frmSearch)
+                                              frm.cboMainGroup.Text = mainGroup
+                                              frm.txtAlias.Text = name
+                                              frm.txtCode.Text = code
+                                              frm.chkCode.Checked = checked
+                                              frm.btnSearch.PerformClick()
+                                              Assert.Equal(found, String.Join(" ", CType(frm.DataGridView1.DataSource, DataTable).Rows.Cast(Of DataRow).Select(Function(r) r("Aliases"))))
+                                              f.Close()
+                                          End Sub)
+            host.Addin.ProcessShortcut("Ctrl+Shift+S")
+            answers.Check()
+        End Using
+    End Sub
+
+    ''' <summary>Opens Settings Code Library on Snippet Code and, for each name, types it, chooses the sub group and presses the button.</summary>
+    Private Shared Function Settings(ByVal host As Host, ByVal button As String, ByVal chosen As String, ByVal messages As Integer, ParamArray names As String()) As Answers
+        Dim answers As New Answers()
+        answers.Answer("Settings Code Library", Sub(f)
+                                                    Dim frm As BribeTo.frmSettings = CType(f, BribeTo.frmSettings)
+                                                    frm.cboMainGroup.Text = "Snippet Code"
+                                                    For Each name As String In names
+                                                        frm.txtName.Text = name
+                                                        frm.lstSubGroups.SelectedIndex = frm.lstSubGroups.FindStringExact(chosen)
+                                                        Answers.Find(Of Button)(f, button).PerformClick()
+                                                    Next
+                                                    f.Close()
+                                                End Sub)
+        For i As Integer = 1 To messages
+            answers.Press("OK")
+        Next
+        host.Click("SETTINGS")
+        answers.Check()
+        Return answers
+    End Function
+
+    <Fact>
+    Public Sub Settings_adds_a_sub_group_once()
+        Dim library As New Library()
+        Dim host As Host = Start(library)
+        Assert.Contains("already exists", Settings(host, "Add", "", 1, "Forms", "forms").Messages.Single())
+        Assert.Equal({"Forms"}, library.Rows("SELECT Sub_Groups FROM _SubGroups WHERE Main_Groups = 'Snippet Code' AND Sub_Groups = 'Forms'"))
+    End Sub
+
+    <Fact>
+    Public Sub Settings_renames_a_sub_group_with_its_snippets()
+        Dim library As New Library()
+        Dim host As Host = Start(library)
+        Store(library)
+        Settings(host, "Rename", "Text", 0, "Words")
+        Assert.Equal({"Math", "Words"}, library.Rows("SELECT Sub_Groups FROM _SubGroups WHERE Main_Groups = 'Snippet Code' ORDER BY Sub_Groups"))
+        Assert.Equal({"Words", "Math", "Words", "Text"}, library.Rows("SELECT Sub_Group FROM _Code ORDER BY ID"))
+    End Sub
+
+    <Fact>
+    Public Sub Settings_deletes_only_an_unused_sub_group()
+        Dim library As New Library()
+        Dim host As Host = Start(library)
+        Store(library)
+        Assert.Contains("still holds code", Settings(host, "Delete", "Text", 1, "").Messages.Single())
+        library.Rows("DELETE FROM _Code WHERE Sub_Group = 'Math'")
+        Settings(host, "Delete", "Math", 0, "")
+        Assert.Equal({"Text"}, library.Rows("SELECT Sub_Groups FROM _SubGroups WHERE Main_Groups = 'Snippet Code'"))
+        Assert.False(BribeTo.modMain.Status)
+    End Sub
+
+    <Theory>
+    <InlineData("Yes", "add Mod")>
+    <InlineData("No", "greet add bye Mod")>
+    Public Sub Batch_delete_removes_the_chosen_sub_groups_snippets(ByVal answer As String, ByVal left As String)
+        Dim library As New Library()
+        Dim host As Host = Start(library)
+        Store(library)
+        Using answers As New Answers()
+            answers.Answer("Batch Delete", Sub(f)
+                                               Dim frm As BribeTo.frmBatch = CType(f, BribeTo.frmBatch)
+                                               frm.cboMainGroup.Text = "Snippet Code"
+                                               frm.lstSubGroups.SelectedIndex = frm.lstSubGroups.FindStringExact("Text")
+                                               frm.btnDelete.PerformClick()
+                                               f.Close()
+                                           End Sub).Press(answer)
+            If answer = "Yes" Then answers.Press("OK")
+            host.Click("BATCH")
+            answers.Check()
+        End Using
+        Assert.Equal(left, String.Join(" ", library.Rows("SELECT Code_Name FROM _Code ORDER BY ID")))
+    End Sub
+
 End Class

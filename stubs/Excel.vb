@@ -30,7 +30,7 @@ Namespace VBIDE
             Dim names As New List(Of String)({"Menu Bar", "Standard", "Edit", "Debug", "UserForm", "Document", "Project Window", "Project Window (Break)",
                                               "Code Window", "Code Window (Break)", "Watch Window", "Immediate Window", "Locals Window", "Project Window Insert"})
             CommandBars = New Office.CommandBars(names)
-            ActiveVBProject = New VBProject(Me)
+            ActiveVBProject = New VBProject()
             ActiveCodePane = ActiveVBProject.VBComponents.Add(vbext_ComponentType.vbext_ct_StdModule).CodeModule.CodePane
         End Sub
 
@@ -40,11 +40,7 @@ Namespace VBIDE
     End Class
 
     Public Class VBProject
-        Public Sub New(ByVal vbe As VBE)
-            VBComponents = New VBComponents()
-        End Sub
-
-        Public ReadOnly Property VBComponents As VBComponents
+        Public ReadOnly Property VBComponents As New VBComponents()
     End Class
 
     Public Class VBComponents

@@ -9,16 +9,11 @@ Namespace Office
     End Enum
 
     Public Enum MsoButtonStyle
-        msoButtonAutomatic = 0
-        msoButtonIcon = 1
-        msoButtonCaption = 2
         msoButtonIconAndCaption = 3
     End Enum
 
     ''' <summary>The host's bars, indexed from 1.</summary>
     Public Class CommandBars
-        Implements IEnumerable
-
         Private ReadOnly m_Bars As New List(Of CommandBar)
 
         Public Sub New(ByVal names As IEnumerable(Of String))
@@ -41,7 +36,7 @@ Namespace Office
 
         ''' <summary>Every control on every bar, popups' contents included, that matches what is given.</summary>
         Public Function FindControls(Optional ByVal Type As Object = Nothing, Optional ByVal Id As Object = Nothing, Optional ByVal Tag As Object = Nothing, Optional ByVal Visible As Object = Nothing) As CommandBarControls
-            Dim found As New CommandBarControls(Me, Nothing)
+            Dim found As New CommandBarControls(Me)
             For Each bar As CommandBar In m_Bars
                 For Each ctrl As CommandBarControl In bar.Controls.AllControls()
                     If (Type Is Nothing OrElse ctrl.Type = CType(Type, MsoControlType)) AndAlso
@@ -50,16 +45,12 @@ Namespace Office
             Next
             Return found
         End Function
-
-        Public Function GetEnumerator() As IEnumerator Implements IEnumerable.GetEnumerator
-            Return m_Bars.GetEnumerator()
-        End Function
     End Class
 
     Public Class CommandBar
         Public Sub New(ByVal name As String, ByVal owner As CommandBars)
             Me.Name = name
-            Controls = New CommandBarControls(owner, Nothing)
+            Controls = New CommandBarControls(owner)
         End Sub
 
         Public ReadOnly Property Name As String
@@ -71,11 +62,9 @@ Namespace Office
 
         Friend ReadOnly Items As New List(Of CommandBarControl)
         Private ReadOnly m_Owner As CommandBars
-        Private ReadOnly m_Parent As CommandBarPopup
 
-        Friend Sub New(ByVal owner As CommandBars, ByVal parent As CommandBarPopup)
+        Friend Sub New(ByVal owner As CommandBars)
             m_Owner = owner
-            m_Parent = parent
         End Sub
 
         Public Function Add(Optional ByVal Type As Object = MsoControlType.msoControlButton, Optional ByVal Id As Object = Nothing, Optional ByVal Parameter As Object = Nothing, Optional ByVal Before As Object = Nothing, Optional ByVal Temporary As Object = Nothing) As CommandBarControl
@@ -141,7 +130,7 @@ Namespace Office
         Inherits CommandBarControl
 
         Friend Sub New(ByVal owner As CommandBars)
-            Controls = New CommandBarControls(owner, Me)
+            Controls = New CommandBarControls(owner)
         End Sub
 
         Public ReadOnly Property Controls As CommandBarControls

@@ -14,12 +14,12 @@ Public Class frmBatch
 
     Private Sub btnDelete_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnDelete.Click
         If lstSubGroups.SelectedIndex < 0 Then
-            MessageBox.Show("Choose a sub group first.", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Show_Message("Choose a sub group first.")
             Exit Sub
         End If
         If MessageBox.Show("Delete all the code of " & cboMainGroup.Text & " / " & lstSubGroups.Text & "?", My.Application.Info.Title, MessageBoxButtons.YesNo, MessageBoxIcon.Question) <> DialogResult.Yes Then Exit Sub
         If clsBatch.Delete_Data(cboMainGroup.Text, lstSubGroups.Text) Then
-            MessageBox.Show("The code of " & lstSubGroups.Text & " has been deleted.", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Show_Message("The code of " & lstSubGroups.Text & " has been deleted.")
         End If
     End Sub
 

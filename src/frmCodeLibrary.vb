@@ -33,13 +33,13 @@ Public Class frmCodeLibrary
     ''' <summary>False, with a message, when no alias is chosen.</summary>
     Private Function Alias_Chosen() As Boolean
         If lstAliases.SelectedIndex >= 0 Then Return True
-        MessageBox.Show("Choose an alias first.", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
+        Show_Message("Choose an alias first.")
         Return False
     End Function
 
     Private Sub btnUpdate_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnUpdate.Click
         If Alias_Chosen() AndAlso clsCode.UpDate_Record(txtCode.Text, txtNote.Text, lstAliases.Text, cboSubGroup.Text, cboMainGroup.Text) Then
-            MessageBox.Show("The code has been updated.", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Show_Message("The code has been updated.")
         End If
     End Sub
 

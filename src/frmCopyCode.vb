@@ -18,11 +18,11 @@ Public Class frmCopyCode
             Exit Sub
         End If
         If clsVBACode.Alias_Exist(lblMainGroup.Text, cboSubGroup.Text, txtAlias.Text) Then
-            MessageBox.Show("The sub group already holds the alias " & txtAlias.Text & ".", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Show_Message("The sub group already holds the alias " & txtAlias.Text & ".")
             Exit Sub
         End If
         If clsVBACode.Insert_Code_DB(lblMainGroup.Text, cboSubGroup.Text, txtAlias.Text, txtNote.Text, txtCode.Text) Then
-            MessageBox.Show("The code has been stored in the library.", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Show_Message("The code has been stored in the library.")
             Close()
         End If
     End Sub

@@ -24,7 +24,7 @@ Public Class frmInsert
 
     Private Sub btnInsert_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnInsert.Click
         If lstAliases.SelectedIndex < 0 Then
-            MessageBox.Show("Choose the code to insert first.", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Show_Message("Choose the code to insert first.")
             Exit Sub
         End If
         Dim VBE As VBIDE.VBE = CType(AddinExpress.MSO.ADXAddinModule.CurrentInstance, AddinModule).ExcelApp.VBE

@@ -17,7 +17,7 @@ Public Class frmNETWizard
         Catch ex As Exception
         End Try
         If PropertyGrid1.SelectedObject Is Nothing Then
-            MessageBox.Show("The provider " & lstProviders.Text & " can't build a connection string.", My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
+            Show_Message("The provider " & lstProviders.Text & " can't build a connection string.")
         End If
     End Sub
 

@@ -12,10 +12,6 @@ Public Class frmSettings
         lstSubGroups.SelectedIndex = -1
     End Sub
 
-    Private Sub Show_Message(ByVal Text As String)
-        MessageBox.Show(Text, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
-    End Sub
-
     ''' <summary>True when a main group is chosen and the name is not empty; else points it out.</summary>
     Private Function Name_Given() As Boolean
         ErrorProvider1.Clear()

@@ -15,7 +15,8 @@ Module modMain
     ''' <summary>The four main groups of the code library, as oConBtn_Click passes them.</summary>
     Public ReadOnly MainGroups As String() = {"Snippet Code", "SQL Queries", "Procedures", "Modules"}
 
-    Private Sub Show_Message(ByVal Text As String)
+    ''' <summary>An information box under the add-in's title; the forms use it too.</summary>
+    Friend Sub Show_Message(ByVal Text As String)
         MessageBox.Show(Text, My.Application.Info.Title, MessageBoxButtons.OK, MessageBoxIcon.Information)
     End Sub
 

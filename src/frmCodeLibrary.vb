@@ -9,6 +9,7 @@ Public Class frmCodeLibrary
     Private Sub cboMainGroup_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboMainGroup.SelectedIndexChanged
         cboSubGroup.DisplayMember = "Sub_Groups"
         cboSubGroup.DataSource = clsCode.Get_SubGroups(cboMainGroup.Text)
+        Update_Aliases()
     End Sub
 
     Private Sub cboSubGroup_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cboSubGroup.SelectedIndexChanged

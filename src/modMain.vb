@@ -159,8 +159,13 @@ Module modMain
         Help.ShowHelp(Nothing, Path.Combine(Path.GetDirectoryName(New Uri(sPath).LocalPath), "NET Co Library.chm"))
     End Sub
 
+    ''' <summary>Opens the author's page; where the OS is Unix, through xdg-open.</summary>
     Public Sub Visit_Link()
-        Process.Start("http://www.example.com/")
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            Process.Start("xdg-open", "http://www.example.com/")
+        Else
+            Process.Start("http://www.example.com/")
+        End If
     End Sub
 
     Public Sub Show_About()

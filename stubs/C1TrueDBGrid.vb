@@ -196,7 +196,9 @@ Namespace C1.Win.C1TrueDBGrid
             End Set
         End Property
 
+        ''' <summary>The cell's value; Nothing for a row that the grid does not hold.</summary>
         Public Function CellValue(ByVal row As Integer) As Object
+            If row < 0 OrElse row >= m_Grid.RowCount Then Return Nothing
             Return m_Grid.Rows(row).Cells(m_Index).Value
         End Function
 

@@ -149,6 +149,19 @@ Public Class CodeTests
     End Sub
 
     <Fact>
+    Public Sub Code_library_shows_no_alias_of_another_main_group()
+        Dim library As New Library()
+        Dim host As Host = Start(library)
+        Store(library)
+        library.Rows("DELETE FROM _SubGroups WHERE Main_Groups = 'Modules'")
+        Library_Steps(host, 0, Sub(frm)
+                                   Choose(frm, "Text", "greet")
+                                   frm.cboMainGroup.Text = "Modules"
+                                   Assert.Equal({"0", "", ""}, {frm.lstAliases.Items.Count.ToString(), frm.txtCode.Text, frm.txtNote.Text})
+                               End Sub)
+    End Sub
+
+    <Fact>
     Public Sub Code_library_deletes_the_chosen_alias_alone()
         Dim library As New Library()
         Dim host As Host = Start(library)

@@ -104,8 +104,8 @@ Public Class Answers
         For Each f As Form In Application.OpenForms
             If f.Visible Then top = f
         Next
-        ' Twenty seconds without the awaited form fail the test.
-        If m_Ticks > 200 Then Fail(New TimeoutException("No form for the step " & m_Steps.Peek().Item1))
+        ' Twenty seconds without the awaited form, or with a form that no step awaits, fail the test.
+        If m_Ticks > 200 Then Fail(New TimeoutException("No form for the step " & If(m_Steps.Count = 0, "after the last", m_Steps.Peek().Item1)))
         If top Is Nothing OrElse m_Steps.Count = 0 OrElse Not top.Text.Contains(m_Steps.Peek().Item1) Then Return
         If top.GetType().Name = "MessageBoxForm" Then Messages.Add(CStr(top.GetType().GetField("msgbox_text", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).GetValue(top)))
         m_Ticks = 0

@@ -42,6 +42,32 @@ Public Class MaintenanceTests
     End Sub
 
     <Fact>
+    Public Sub Connections_library_on_an_empty_library_deletes_nothing_and_the_link_starts_xdg_open()
+        Dim library As New Library()
+        Dim record As String = Path.GetTempFileName()
+        Environment.SetEnvironmentVariable("RECORD", record)
+        Environment.SetEnvironmentVariable("PATH", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "open") & ":" & Environment.GetEnvironmentVariable("PATH"))
+        Dim host As New Host()
+        Using answers As New Answers()
+            answers.Answer("Connections's Library", Sub(f)
+                                                        Answers.Find(Of Button)(f, "Delete Connection").PerformClick()
+                                                        Assert.True(f.Visible)
+                                                        Dim link As LinkLabel = Answers.Find(Of LinkLabel)(f)
+                                                        GetType(LinkLabel).GetMethod("OnLinkClicked", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(link, {New LinkLabelLinkClickedEventArgs(link.Links(0))})
+                                                        f.Close()
+                                                    End Sub)
+            host.Addin.ProcessShortcut("Ctrl+Shift+Z")
+            answers.Check()
+        End Using
+        Assert.Empty(library.Rows("SELECT * FROM _Connections"))
+        For i As Integer = 1 To 100
+            If File.ReadAllText(record) <> String.Empty Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Assert.Equal("http://www.example.com/", File.ReadAllText(record).Trim())
+    End Sub
+
+    <Fact>
     Public Sub Move_database_moves_the_file_and_refuses_a_folder_that_holds_one()
         Dim library As New Library()
         Dim target As String = Path.Combine(library.Folder, "moved")

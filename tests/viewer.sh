@@ -1,3 +1,3 @@
 #!/bin/sh
-# Stands in for the help viewer: writes down the file it was asked to show.
+# Stands in for the help viewer and xdg-open: writes down what it was asked to show.
 echo "$1" > "$RECORD"

@@ -90,6 +90,8 @@ Module Program
                 Case Else
                     Console.WriteLine("commands: open FILE, select L1 C1 L2 C2, click PARAMETER, key SHORTCUT, menus, code, quit")
             End Select
+            ' Excel's message loop: a closed form leaves the screen at once.
+            System.Windows.Forms.Application.DoEvents()
             line = Console.ReadLine()
         End While
         For Each module1 As AddinExpress.MSO.ADXAddinModule In addins

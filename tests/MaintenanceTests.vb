@@ -41,6 +41,15 @@ Public Class MaintenanceTests
         Assert.Equal("Data Source=b", Clipboard.GetText())
     End Sub
 
+    ''' <summary>What tests/viewer.sh wrote down, once it has; it runs as a process of its own.</summary>
+    Private Shared Function Recorded(ByVal record As String) As String
+        For i As Integer = 1 To 100
+            If File.Exists(record) AndAlso File.ReadAllText(record) <> String.Empty Then Exit For
+            Threading.Thread.Sleep(100)
+        Next
+        Return File.ReadAllText(record).Trim()
+    End Function
+
     <Fact>
     Public Sub Connections_library_on_an_empty_library_deletes_nothing_and_the_link_starts_xdg_open()
         Dim library As New Library()
@@ -60,11 +69,7 @@ Public Class MaintenanceTests
             answers.Check()
         End Using
         Assert.Empty(library.Rows("SELECT * FROM _Connections"))
-        For i As Integer = 1 To 100
-            If File.ReadAllText(record) <> String.Empty Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Assert.Equal("http://www.example.com/", File.ReadAllText(record).Trim())
+        Assert.Equal("http://www.example.com/", Recorded(record))
     End Sub
 
     <Fact>
@@ -119,11 +124,7 @@ Public Class MaintenanceTests
         Environment.SetEnvironmentVariable("MONO_HELP_VIEWER", Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "viewer.sh"))
         Dim host As New Host()
         host.Click("HELP")
-        For i As Integer = 1 To 100
-            If File.Exists(record) AndAlso File.ReadAllText(record) <> String.Empty Then Exit For
-            Threading.Thread.Sleep(100)
-        Next
-        Assert.Equal(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NET Co Library.chm"), File.ReadAllText(record).Trim())
+        Assert.Equal(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "NET Co Library.chm"), Recorded(record))
     End Sub
 
 End Class

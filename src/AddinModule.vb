@@ -234,6 +234,12 @@ Public Class AddinModule
         oBtn.Delete()
 
       Next
+      ' What is still tagged sTag are the two Project Window buttons, which are not temporary.
+      For Each oBtn In ExcelApp.VBE.CommandBars.FindControls(Tag:=Me.sTag)
+
+        oBtn.Delete()
+
+      Next
 
     Catch ex As Exception
       Return
@@ -570,7 +576,7 @@ Public Class AddinModule
       End With
 
       ' These two buttons are added without the Temporary flag, and their Tag is sTag, not
-      ' sTagMain.
+      ' sTagMain, so Delete_Menu looks for them by sTag.
       oCMBar3 = ExcelApp.VBE.CommandBars(14)
       oBtn = CType(oCMBar3.Controls.Add(Office.MsoControlType.msoControlButton), Office.CommandBarButton)
       With oBtn
@@ -597,6 +603,7 @@ Public Class AddinModule
       oConBtn = oBtn
 
     Catch ex As Exception
+      MessageBox.Show(ex.ToString(), My.Application.Info.Title.ToString())
       Return
     Finally
       ' This only drops the local references. The controls themselves stay in the VBE.

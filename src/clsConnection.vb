@@ -31,8 +31,9 @@ Public Class clsConnection
             MessageBox.Show(ex.ToString, My.Application.Info.Title.ToString)
             Return False
         Finally
-            ' Only the command is disposed here, because conn is reused by the insert command
+            ' The connection is only closed here, because conn is reused by the insert command
             ' below.
+            conn.Close()
             cmd.Dispose()
             cmd = Nothing
         End Try

@@ -113,6 +113,7 @@ Public Class frmConnection
 
         If m_NewName.Length > 15 Then
             ErrorProvider1.SetError(C1TrueDBGrid1, "The name is too long.")
+            C1TrueDBGrid1.Columns(1).Value = m_Name
             Exit Sub
         End If
 

@@ -35,10 +35,11 @@ Public Class AddinTests
     End Sub
 
     <Fact>
-    Public Sub Unload_leaves_no_control_tagged_Main()
+    Public Sub Unload_leaves_no_control_tagged_Main_or_NETCo()
         Dim host As New Host()
         host.Addin.OnDisconnection()
         Assert.Empty(host.App.VBE.CommandBars.FindControls(Tag:="Main").Cast(Of Object))
+        Assert.Empty(host.App.VBE.CommandBars.FindControls(Tag:=".NETCo").Cast(Of Object))
     End Sub
 
     <Fact>

@@ -99,7 +99,7 @@ Public Class AddinModule
     Me.AdxRibbonTab1.Controls.Add(Me.AdxRibbonGroup1)
     Me.AdxRibbonTab1.Id = "adxRibbonTab_28d72fedab184acc932db978086e2312"
     Me.AdxRibbonTab1.IdMso = "TabDeveloper"
-    Me.AdxRibbonTab1.Ribbons = CType(524288, AddinExpress.MSO.ADXRibbons)
+    Me.AdxRibbonTab1.Ribbons = AddinExpress.MSO.ADXRibbons.msrExcelWorkbook
     '
     'AdxRibbonGroup1
     '
@@ -107,7 +107,7 @@ Public Class AddinModule
     Me.AdxRibbonGroup1.Controls.Add(Me.AdxRibbonButton1)
     Me.AdxRibbonGroup1.Controls.Add(Me.AdxRibbonButton2)
     Me.AdxRibbonGroup1.Id = "adxRibbonGroup_03b3ae84b22c4786936303154284679a"
-    Me.AdxRibbonGroup1.Ribbons = CType(524288, AddinExpress.MSO.ADXRibbons)
+    Me.AdxRibbonGroup1.Ribbons = AddinExpress.MSO.ADXRibbons.msrExcelWorkbook
     Me.AdxRibbonGroup1.ScreenTip = ""
     Me.AdxRibbonGroup1.SuperTip = ""
     '
@@ -116,7 +116,7 @@ Public Class AddinModule
     Me.AdxRibbonButton1.Id = "adxRibbonButton_d2df3e557840423e998fc8d75793c461"
     Me.AdxRibbonButton1.IdMso = "ComAddInsDialog"
     Me.AdxRibbonButton1.ImageMso = "SharingOpenWssDiscussionList"
-    Me.AdxRibbonButton1.Ribbons = CType(524288, AddinExpress.MSO.ADXRibbons)
+    Me.AdxRibbonButton1.Ribbons = AddinExpress.MSO.ADXRibbons.msrExcelWorkbook
     Me.AdxRibbonButton1.ScreenTip = "Show COM Add-ins dialog"
     Me.AdxRibbonButton1.Size = AddinExpress.MSO.ADXRibbonXControlSize.Large
     Me.AdxRibbonButton1.SuperTip = "Show COM Add-ins dialog"
@@ -126,7 +126,7 @@ Public Class AddinModule
     Me.AdxRibbonButton2.Id = "adxRibbonButton_2df51e4bf1f24cadbab7b8bbc67eade2"
     Me.AdxRibbonButton2.IdMso = "AddInManager"
     Me.AdxRibbonButton2.ImageMso = "FunctionsTextInsertGallery"
-    Me.AdxRibbonButton2.Ribbons = CType(524288, AddinExpress.MSO.ADXRibbons)
+    Me.AdxRibbonButton2.Ribbons = AddinExpress.MSO.ADXRibbons.msrExcelWorkbook
     Me.AdxRibbonButton2.ScreenTip = "Show Add-in Manager"
     Me.AdxRibbonButton2.Size = AddinExpress.MSO.ADXRibbonXControlSize.Large
     Me.AdxRibbonButton2.SuperTip = "Show Add-in Manager"
@@ -258,7 +258,6 @@ Public Class AddinModule
     Dim oPopup2 As Office.CommandBarPopup
     Dim oPopup21 As Office.CommandBarPopup
     Dim oPopup22 As Office.CommandBarPopup
-    Dim oPopup4 As Office.CommandBarPopup
     Dim oCMBar As Office.CommandBar
     Dim oCMBar2 As Office.CommandBar
     Dim oCMBar3 As Office.CommandBar
@@ -608,7 +607,6 @@ Public Class AddinModule
     Finally
       ' This only drops the local references. The controls themselves stay in the VBE.
       oBtn = Nothing
-      oPopup4 = Nothing
       oPopup22 = Nothing
       oPopup21 = Nothing
       oPopup2 = Nothing
